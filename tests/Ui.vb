@@ -104,6 +104,18 @@ Module Ui
         Return form
     End Function
 
+    ''' <summary>
+    ''' Runs this assembly as a program (see Scenario) and fails with its output when it fails.
+    ''' </summary>
+    Public Sub RunAsProgram(ParamArray args() As String)
+        Dim start As New ProcessStartInfo(New Uri(GetType(Ui).Assembly.CodeBase).LocalPath, String.Join(" ", args.Select(Function(a) """" & a & """"))) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
+        Using program = Process.Start(start)
+            Dim output As String = program.StandardOutput.ReadToEnd() & program.StandardError.ReadToEnd()
+            program.WaitForExit()
+            Assert.True(program.ExitCode = 0, output)
+        End Using
+    End Sub
+
     Private Function AllControls(parent As Control) As IEnumerable(Of Control)
         Return parent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
     End Function
@@ -119,11 +131,15 @@ Module Tape
     Public Const PULSE_ONE As Byte = &H40
     Public Const PULSE_SYNC As Byte = &H60
 
-    Public Function Blocks(file As String) As List(Of List(Of Byte))
+    Public Function Pulses(file As String) As Byte()
+        Return IO.File.ReadAllBytes(file).Skip(20).ToArray()
+    End Function
+
+    Public Function Blocks(pulses As IEnumerable(Of Byte)) As List(Of List(Of Byte))
         Dim result As New List(Of List(Of Byte))
         Dim bits As Integer = 0
         Dim value As Integer = 0
-        For Each pulse As Byte In IO.File.ReadAllBytes(file).Skip(20)
+        For Each pulse As Byte In pulses
             If pulse = PULSE_SYNC Then
                 result.Add(New List(Of Byte))
                 bits = 0
