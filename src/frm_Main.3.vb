@@ -221,29 +221,30 @@ Partial Public Class frm_Main
                 Select Case xmlrSettings.NodeType
                     Case XmlNodeType.Element
 
-                        ' ReadInnerXml moves the reader off this element. The later If tests in
+                        ' ReadInnerXml, and ReadElementContentAsString (which unescapes the text
+                        ' fields), move the reader off this element. The later If tests in
                         ' this pass then see the following whitespace node, whose empty name
                         ' matches none of them.
                         If xmlrSettings.Name = "Datapath" Then
-                            txt_ProjectDataPath.Text = xmlrSettings.ReadInnerXml.ToString
+                            txt_ProjectDataPath.Text = xmlrSettings.ReadElementContentAsString
                         End If
                         If xmlrSettings.Name = "Series" Then
-                            txt_series.Text = xmlrSettings.ReadInnerXml.ToString
+                            txt_series.Text = xmlrSettings.ReadElementContentAsString
                         End If
                         If xmlrSettings.Name = "Title" Then
-                            txt_title.Text = xmlrSettings.ReadInnerXml.ToString
+                            txt_title.Text = xmlrSettings.ReadElementContentAsString
                         End If
                         If xmlrSettings.Name = "Author" Then
-                            txt_author.Text = xmlrSettings.ReadInnerXml.ToString
+                            txt_author.Text = xmlrSettings.ReadElementContentAsString
                         End If
                         If xmlrSettings.Name = "Illustrator" Then
-                            txt_illustrator.Text = xmlrSettings.ReadInnerXml.ToString
+                            txt_illustrator.Text = xmlrSettings.ReadElementContentAsString
                         End If
                         If xmlrSettings.Name = "Buildby" Then
-                            txt_buildby.Text = xmlrSettings.ReadInnerXml.ToString
+                            txt_buildby.Text = xmlrSettings.ReadElementContentAsString
                         End If
                         If xmlrSettings.Name = "Playerfilename" Then
-                            txt_PlayerFilename.Text = xmlrSettings.ReadInnerXml.ToString
+                            txt_PlayerFilename.Text = xmlrSettings.ReadElementContentAsString
                         End If
                         If xmlrSettings.Name = "Max_duration" Then
                             cmb_Duration.SelectedIndex = Val(xmlrSettings.ReadInnerXml.ToString)
@@ -301,7 +302,7 @@ Partial Public Class frm_Main
                         End If
 
                         If xmlrSettings.Name = "Image" Then
-                            frame_imagefilename(current_id) = xmlrSettings.ReadInnerXml.ToString
+                            frame_imagefilename(current_id) = xmlrSettings.ReadElementContentAsString
                         End If
                         If xmlrSettings.Name = "Contrast" Then
                             frame_contrast(current_id) = Val(xmlrSettings.ReadInnerXml.ToString)
@@ -321,16 +322,16 @@ Partial Public Class frm_Main
                         End If
 
                         If xmlrSettings.Name = "Subtitle_A1" Then
-                            frame_text_A1(current_id) = xmlrSettings.ReadInnerXml.ToString
+                            frame_text_A1(current_id) = xmlrSettings.ReadElementContentAsString
                         End If
                         If xmlrSettings.Name = "Subtitle_A2" Then
-                            frame_text_A2(current_id) = xmlrSettings.ReadInnerXml.ToString
+                            frame_text_A2(current_id) = xmlrSettings.ReadElementContentAsString
                         End If
                         If xmlrSettings.Name = "Subtitle_B1" Then
-                            frame_text_B1(current_id) = xmlrSettings.ReadInnerXml.ToString
+                            frame_text_B1(current_id) = xmlrSettings.ReadElementContentAsString
                         End If
                         If xmlrSettings.Name = "Subtitle_B2" Then
-                            frame_text_B2(current_id) = xmlrSettings.ReadInnerXml.ToString
+                            frame_text_B2(current_id) = xmlrSettings.ReadElementContentAsString
                         End If
                 End Select
             End While
