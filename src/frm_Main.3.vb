@@ -639,6 +639,8 @@ Partial Public Class frm_Main
         If OpenFileDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
             duration = clsStripStream.Measure_duration(OpenFileDialog.FileName)
             ' The duration is shown as minutes and zero-padded seconds. 125 seconds gives "2:05".
+            ' Rounded to whole seconds first: 59.7 seconds shows as 1:00, not as 1:60.
+            duration = Math.Round(duration)
             duration_minutes = CInt(duration \ 60).ToString
             duration_seconds = (CInt(duration Mod 60.0)).ToString("D2")
             MessageBox.Show(OpenFileDialog.FileName & " " & vbNewLine & vbNewLine & "Has a duration of " & duration_minutes & ":" & duration_seconds)
