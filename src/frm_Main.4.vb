@@ -128,7 +128,7 @@ Partial Public Class frm_Main
         If OpenFileDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ' Frame images must live in the project data folder, since only the bare file name is
             ' stored. A file from elsewhere is used only after it is copied there.
-            If txt_ProjectDataPath.Text <> Path.GetDirectoryName(OpenFileDialog.FileName) Then
+            If Path.GetFullPath(txt_ProjectDataPath.Text) <> Path.GetDirectoryName(OpenFileDialog.FileName) Then
                 If MessageBox.Show("The use of files outside the datafolder is not allowed. Do you want to make a copy of the selected file to the project folder and use the copy?", "Copy file to project folder?", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
                     If My.Computer.FileSystem.FileExists(txt_ProjectDataPath.Text & "\" & OpenFileDialog.SafeFileName) Then
                         If MessageBox.Show("Error: there is a file with the same name in that folder. Do you want to replace it?", "Overwrite existing file in project folder?", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
@@ -160,7 +160,7 @@ Partial Public Class frm_Main
         OpenFileDialog.InitialDirectory = txt_ProjectDataPath.Text
         OpenFileDialog.FileName = ""
         If OpenFileDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            If txt_ProjectDataPath.Text <> Path.GetDirectoryName(OpenFileDialog.FileName) Then
+            If Path.GetFullPath(txt_ProjectDataPath.Text) <> Path.GetDirectoryName(OpenFileDialog.FileName) Then
                 If MessageBox.Show("The use of files outside the datafolder is not allowed. Do you want to make a copy of the selected file to the project folder and use the copy?", "Copy file to project folder?", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
                     If My.Computer.FileSystem.FileExists(txt_ProjectDataPath.Text & "\" & OpenFileDialog.SafeFileName) Then
                         If MessageBox.Show("Error: there is a file with the same name in that folder. Do you want to replace it?", "Overwrite existing file in project folder?", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
