@@ -344,11 +344,11 @@ Partial Public Class frm_Main
         ' locked until the file has been written.
         bmpData = bmp.LockBits(rect, Drawing.Imaging.ImageLockMode.ReadWrite, pixelFormat)
         scan0 = bmpData.Scan0
-        ' This length counts width*height*3 bytes and adds nothing for the row stride.
-        Length = bmp.Width * bmp.Height * 3
+        ' Each row of the locked bits takes Stride bytes, which may pad the row after its pixels.
+        Length = bmpData.Stride * bmp.Height
         ' ReDim takes an upper bound, so both arrays hold one element more than their count.
         ReDim bits(Length)
-        ReDim unpackedimage(Length / 3)
+        ReDim unpackedimage(bmp.Width * bmp.Height)
 
         System.Runtime.InteropServices.Marshal.Copy(scan0, bits, 0, Length)
 
@@ -356,16 +356,17 @@ Partial Public Class frm_Main
         For j = 0 To unpackedimage.Length - 1
             ' Only the first byte of each pixel is read. The dithered image is black and white, so
             ' one channel stands for the whole pixel.
-            unpackedimage(j) = bits(j * 3)
+            unpackedimage(j) = bits((j \ bmp.Width) * bmpData.Stride + (j Mod bmp.Width) * 3)
         Next j
 
         Dim fs As New IO.FileStream(Filename, IO.FileMode.Create)
         Dim x As Integer, y As Integer, b As Byte
         Dim ix As Integer, iy As Integer
         ' Bands stop at Height-8, so a partial bottom band is dropped. For example, with height
-        ' 100 the last band starts at row 88 and rows 96-99 are not written.
+        ' 100 the last band starts at row 88 and rows 96-99 are not written. Cells stop at
+        ' Width-8 in the same way.
         For y = 0 To bmp.Height - 7 - 1 Step 8
-            For x = 0 To bmp.Width - 1 Step 8
+            For x = 0 To bmp.Width - 7 - 1 Step 8
                 For iy = 0 To 7 Step +1
                     b = 0
                     For ix = 0 To 7
