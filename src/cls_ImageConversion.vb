@@ -15,34 +15,21 @@ Public Class cls_ImageConversion
         Dim brightness As Single = bright / 100
         Dim contrast As Single = contr / 100
 
-        Dim g As Graphics
-        Dim ia As New System.Drawing.Imaging.ImageAttributes
-        Dim cm As System.Drawing.Imaging.ColorMatrix
-        Dim bm_dest As Bitmap
-        Dim rc As Rectangle
-        Dim wid As Integer
-        Dim hgt As Integer
+        Dim bm_dest As New Bitmap(bmp)
+        Dim bmpData As Drawing.Imaging.BitmapData = bm_dest.LockBits(New Rectangle(0, 0, bm_dest.Width, bm_dest.Height), Drawing.Imaging.ImageLockMode.ReadWrite, Drawing.Imaging.PixelFormat.Format32bppArgb)
+        Dim argb(bm_dest.Width * bm_dest.Height * 4 - 1) As Byte
+        System.Runtime.InteropServices.Marshal.Copy(bmpData.Scan0, argb, 0, argb.Length)
 
         ' Contrast scales each colour channel and brightness is added as an offset. For example,
-        ' contr 100 keeps colours, and bright 20 adds 0.2, about 51 of 255. Alpha is left
-        ' unchanged.
-        cm = New System.Drawing.Imaging.ColorMatrix(New Single()() _
- { _
-     New Single() {contrast, 0, 0, 0, 0}, _
-     New Single() {0, contrast, 0, 0, 0}, _
-     New Single() {0, 0, contrast, 0, 0}, _
-     New Single() {0, 0, 0, 1, 0}, _
-     New Single() {brightness, brightness, brightness, 0, 1} _
- })
+        ' contr 100 keeps colours, and bright 20 adds 0.2, about 51 of 255. Alpha, the fourth byte
+        ' of each pixel, is left unchanged. Each channel is computed here and clamped to 0..255:
+        ' libgdiplus, which draws under Mono, wraps the values of a colour matrix below 0.
+        For cnt As Integer = 0 To argb.Length - 1
+            If cnt Mod 4 <> 3 Then argb(cnt) = Math.Min(255, Math.Max(0, argb(cnt) * contrast + brightness * 255))
+        Next
 
-        rc = System.Drawing.Rectangle.Round(bmp.GetBounds(System.Drawing.GraphicsUnit.Pixel))
-        wid = bmp.Width
-        hgt = bmp.Height
-
-        bm_dest = New Bitmap(wid, hgt)
-        g = System.Drawing.Graphics.FromImage(bm_dest)
-        ia.SetColorMatrix(cm)
-        g.DrawImage(bmp, rc, 0, 0, wid, hgt, System.Drawing.GraphicsUnit.Pixel, ia)
+        System.Runtime.InteropServices.Marshal.Copy(argb, 0, bmpData.Scan0, argb.Length)
+        bm_dest.UnlockBits(bmpData)
         Return bm_dest
     End Function
 
@@ -53,16 +40,17 @@ Public Class cls_ImageConversion
 
 
         ' The bitmap is changed in place and the same instance is returned. Bytes are in blue,
-        ' green, red order, so cnt + 2 is red.
-        Dim bmpData As Drawing.Imaging.BitmapData = bmp.LockBits(New Rectangle(0, 0, bmp.Width, bmp.Height), Drawing.Imaging.ImageLockMode.ReadWrite, Drawing.Imaging.PixelFormat.Format24bppRgb)
+        ' green, red, alpha order, so cnt + 2 is red. Four bytes a pixel leave no padding at the
+        ' end of a row.
+        Dim bmpData As Drawing.Imaging.BitmapData = bmp.LockBits(New Rectangle(0, 0, bmp.Width, bmp.Height), Drawing.Imaging.ImageLockMode.ReadWrite, Drawing.Imaging.PixelFormat.Format32bppArgb)
         Dim Scan0 As IntPtr = bmpData.Scan0
-        Dim bound As Integer = bmp.Width * bmp.Height * 3
+        Dim bound As Integer = bmp.Width * bmp.Height * 4
 
         Dim rgb(bound - 1) As Byte
 
         System.Runtime.InteropServices.Marshal.Copy(Scan0, rgb, 0, bound)
 
-        For cnt = 0 To rgb.Length - 1 Step 3
+        For cnt = 0 To rgb.Length - 1 Step 4
 
             ' 0 is a weighted luminance mix, 1 is red, 2 is green and 3 is blue.
             Select Case sourcecolor
@@ -102,7 +90,8 @@ Public Class cls_ImageConversion
 
         Dim bmpData As Drawing.Imaging.BitmapData = bmp.LockBits(New Rectangle(0, 0, bmp.Width, bmp.Height), Drawing.Imaging.ImageLockMode.ReadWrite, Drawing.Imaging.PixelFormat.Format24bppRgb)
         Dim Scan0 As IntPtr = bmpData.Scan0
-        Dim bound As Integer = bmp.Width * bmp.Height * 3
+        ' Each row takes Stride bytes, which may pad the row after its pixels.
+        Dim bound As Integer = bmpData.Stride * bmp.Height
 
         Dim rgb(bound - 1) As Byte
         Dim bright As Byte
@@ -110,11 +99,9 @@ Public Class cls_ImageConversion
 
         Dim errormatrix(8) As Integer
         System.Runtime.InteropServices.Marshal.Copy(Scan0, rgb, 0, bound)
-        ' Starts at -3 so the first step lands on byte 0.
-        offset = -3
         For cnt = 0 To bmp.Height - 1
             For cnt2 = 0 To bmp.Width - 1
-                offset = offset + 3
+                offset = cnt * bmpData.Stride + cnt2 * 3
                 ' Only the blue byte is read and receives error, since ToGrayscale left all three
                 ' bytes of each pixel equal.
                 temp = rgb(offset)
@@ -144,7 +131,7 @@ Public Class cls_ImageConversion
 
                 If (cnt + 1 <= bmp.Height - 1) Then
 
-                    offsetnext = offset + 3 * bmp.Width
+                    offsetnext = offset + bmpData.Stride
 
                     If (cnt2 - 2) >= 0 Then
                         rgb(offsetnext - 3) = AddError(rgb(offsetnext - 3), (2 * newpixel))
