@@ -8,6 +8,9 @@ Imports System.Reflection
 Module Ui
 
     Public Function NewForm() As frm_Main
+        ' Mono's file dialogs start in the desktop folder, and refuse some answers where it is
+        ' missing, as on a build machine.
+        Environment.SetEnvironmentVariable("XDG_DESKTOP_DIR", Path.GetTempPath())
         Dim form As New frm_Main
         form.Show()
         Application.DoEvents()
@@ -53,7 +56,9 @@ Module Ui
                         unexpected = "dialog """ & text & """ got the answer """ & answer & """"
                         dialog.Close()
                     Else
-                        button.PerformClick()
+                        ' Clicked after this tick: a dialog that the click opens (such as the
+                        ' question whether to replace a file) then gets ticks of its own.
+                        dialog.BeginInvoke(New MethodInvoker(AddressOf button.PerformClick))
                     End If
                 Next
             End Sub
