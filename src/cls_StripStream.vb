@@ -121,10 +121,11 @@ Public Class cls_StripStream
     ''' One second of a 3 kHz square wave: one pulse is one period.
     ''' </summary>
     Public Sub TestTAP_TestFreq(ByVal file As String)
-        Dim pulses(2999) As Byte
-        For i As Integer = 0 To pulses.Length - 1
-            pulses(i) = TESTTONE_PULSE
-        Next
+        AppendRepeated(file, TESTTONE_PULSE, 3000)
+    End Sub
+
+    Private Sub AppendRepeated(ByVal file As String, ByVal pulse As Byte, ByVal count As Integer)
+        Dim pulses() As Byte = Enumerable.Repeat(pulse, count).ToArray()
         AppendPulses(file, pulses, 0, pulses.Length)
     End Sub
 
@@ -282,11 +283,7 @@ Public Class cls_StripStream
     ''' </summary>
     Public Sub RestoreTapeSpeed(ByVal file As String)
         MarkBlockStart(file)
-        Dim pulses(LEADIN_PULSES - 1) As Byte
-        For i As Integer = 0 To pulses.Length - 1
-            pulses(i) = PULSE_SYNC
-        Next
-        AppendPulses(file, pulses, 0, pulses.Length)
+        AppendRepeated(file, PULSE_SYNC, LEADIN_PULSES)
     End Sub
 
     ''' <summary>
