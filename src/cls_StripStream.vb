@@ -1,5 +1,5 @@
 ''' <summary>
-''' Writes the StripStream tape: a C64 TAP file, version 1. The file starts with a 20-byte header
+''' Writes the tape: a C64 TAP file, version 1. The file starts with a 20-byte header
 ''' ("C64-TAPE-RAW", version byte 1, three zero bytes, the length of the data after the header as
 ''' 4 bytes little-endian). Each data byte is one pulse, its length in units of 8 CPU cycles; a 0
 ''' byte is followed by the pulse length in cycles as 3 bytes little-endian.

@@ -128,7 +128,7 @@ Module Ui
 End Module
 
 ''' <summary>
-''' Reads a StripStream TAP back: the command and payload bytes of each block, as the layout in
+''' Reads an exported TAP back: the command and payload bytes of each block, as the layout in
 ''' cls_StripStream describes it.
 ''' </summary>
 Module Tape
