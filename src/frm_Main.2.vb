@@ -442,6 +442,11 @@ Partial Public Class frm_Main
                 MsgBox("Please select a different location, this folder already contains a stripstream project.")
                 Exit Sub
             End If
+            ' The name is accepted: start from the defaults and an empty frame list, as at the
+            ' start. Minimum goes back to 0 first, because Clear_project sets the counter to 0.
+            numctrl_currentframe.Minimum = 0
+            Set_defaultvalues(0)
+            Clear_project()
             txt_ProjectDataPath.Text = fullprojectdatapath
 
             project.filename = SaveFileDialog.FileName
@@ -459,6 +464,8 @@ Partial Public Class frm_Main
             ' Every new project starts with one frame and is saved at once, so the project file
             ' exists on disk.
             Addframe()
+            ' Frames are numbered from 1, as after Load project.
+            numctrl_currentframe.Minimum = 1
             Save_projectsettings()
         End If
     End Sub

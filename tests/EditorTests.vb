@@ -7,20 +7,44 @@ Public Class EditorTests
     <Fact>
     Public Sub New_project_writes_the_project_with_one_frame_and_refuses_a_taken_name()
         Dim folder = NewFolder()
+        Dim tale As String = Path.Combine(folder, "tale.SST")
         Dim form = NewForm()
-        Run(form, "toolstrip_NewProject_click", Path.Combine(folder, "tale.SST"))
+        Run(form, "toolstrip_NewProject_click", tale)
 
         Assert.True(Directory.Exists(Path.Combine(folder, "tale_data")))
-        Assert.Equal("1", XDocument.Load(Path.Combine(folder, "tale.SST")).Descendants("Frames").Single().Value)
+        Assert.Equal("1", XDocument.Load(tale).Descendants("Frames").Single().Value)
         Assert.Equal(1, form.numctrl_currentframe.Value)
+        ' Everything saved but the data folder, as a new project writes it.
+        Dim content = Function(file As String) XDocument.Load(file).Descendants().Where(Function(x) Not x.HasElements AndAlso x.Name <> "Datapath").Select(Function(x) x.Name.LocalName & "=" & x.Value).ToList()
+        Dim blank = content(tale)
+        ' The down arrow stops at frame 1, and what is typed there is saved.
+        form.numctrl_currentframe.DownButton()
+        form.txt_subtitle_A1.Text = "first"
+        Run(form, "toolstrip_SaveProject_click")
+        Assert.Equal("first", XDocument.Load(tale).Descendants("Subtitle_A1").Single().Value)
 
-        ' A second editor: the file is there (the dialog asks to replace it first), then only the folder.
-        Dim messages = Run(NewForm(), "toolstrip_NewProject_click", Path.Combine(folder, "tale.SST"), "OK", "OK")
+        ' The file is there (the dialog asks to replace it first), then only the folder; the open
+        ' project stays as it was.
+        Dim messages = Run(form, "toolstrip_NewProject_click", tale, "OK", "OK")
         Assert.StartsWith("An error has occured", messages.Last())
         Directory.CreateDirectory(Path.Combine(folder, "story_data"))
-        messages = Run(NewForm(), "toolstrip_NewProject_click", Path.Combine(folder, "story.SST"), "OK")
+        messages = Run(form, "toolstrip_NewProject_click", Path.Combine(folder, "story.SST"), "OK")
         Assert.StartsWith("Please select a different location", messages.Single())
         Assert.False(File.Exists(Path.Combine(folder, "story.SST")))
+        Assert.Equal({tale, "first"}, {form.project.filename, form.txt_subtitle_A1.Text})
+
+        ' New project while a project with three frames is open, made new or loaded: one blank frame.
+        form.txt_series.Text = "Series"
+        form.chk_AddPlayerToOutput.Checked = True
+        Run(form, "btn_AddAfter_Click")
+        Run(form, "btn_AddAfter_Click")
+        Run(form, "toolstrip_SaveProject_click")
+        Dim loaded = NewForm()
+        Run(loaded, "toolstrip_LoadProject_click", tale)
+        Run(form, "toolstrip_NewProject_click", Path.Combine(folder, "b.SST"))
+        Run(loaded, "toolstrip_NewProject_click", Path.Combine(folder, "c.SST"))
+        Assert.Equal(blank, content(Path.Combine(folder, "b.SST")))
+        Assert.Equal(blank, content(Path.Combine(folder, "c.SST")))
     End Sub
 
     <Fact>
