@@ -311,6 +311,10 @@ Partial Public Class frm_Main
     End Sub
 
     Private Sub ExportCurrentImageToHiresBinaryToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportCurrentImageToHiresBinaryToolStripMenuItem.Click
+        If pic_Dest.Image Is Nothing Then
+            MsgBox("Sorry, there is nothing to export...")
+            Exit Sub
+        End If
         SaveFileDialog.Title = "Save current hires image data"
         SaveFileDialog.FileName = "hires_data.bin"
         SaveFileDialog.ValidateNames = False

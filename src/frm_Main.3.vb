@@ -514,7 +514,7 @@ Partial Public Class frm_Main
                 imagefound = Load_image(numctrl_currentframe.Value)
 
                 'shift the image to the right position horizontally
-                If cmb_ImageAlign.SelectedIndex = 1 Then clsStripStream.Separator(SaveFileDialog.FileName, (304 - pic_Dest.Image.Width) / 2)
+                If imagefound = True And cmb_ImageAlign.SelectedIndex = 1 Then clsStripStream.Separator(SaveFileDialog.FileName, (304 - pic_Dest.Image.Width) / 2)
 
                 'Add serie and title metadata every 5 frames
                 If (i Mod 5) = 0 Then clsStripStream.Series(SaveFileDialog.FileName, txt_series.Text)

@@ -97,7 +97,6 @@ Public Class frm_ProgressBar
             Exit Sub
         End If
         ProgressBar1.Value = val
-        ProgressBar1.PerformStep()
     End Sub
 
 End Class

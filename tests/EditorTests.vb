@@ -297,6 +297,9 @@ Public Class EditorTests
     ''' </summary>
     <Fact>
     Public Sub Export_current_image_to_hires_binary_writes_the_preview_in_8x8_cells()
+        ' With no image shown there is nothing to export.
+        Assert.Equal({"Sorry, there is nothing to export..."}, Run(NewForm(), "ExportCurrentImageToHiresBinaryToolStripMenuItem_Click", "OK"))
+
         Dim folder = NewFolder()
         Dim form = NewProject(folder, NewImage(folder, "a.jpg", 130, 96))
         Dim bin As String = Path.Combine(folder, "hires.bin")
