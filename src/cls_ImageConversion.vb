@@ -7,6 +7,7 @@ Public Class cls_ImageConversion
         With System.Drawing.Graphics.FromImage(bitmap)
             .InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
             .DrawImage(bmp, 0, 0, width, height)
+            .Dispose()
             Return bitmap
         End With
     End Function
@@ -134,8 +135,8 @@ Public Class cls_ImageConversion
                     offsetnext = offset + bmpData.Stride
 
                     If (cnt2 - 2) >= 0 Then
-                        rgb(offsetnext - 3) = AddError(rgb(offsetnext - 3), (2 * newpixel))
-                        rgb(offsetnext - 6) = AddError(rgb(offsetnext - 6), (4 * newpixel))
+                        rgb(offsetnext - 3) = AddError(rgb(offsetnext - 3), (4 * newpixel))
+                        rgb(offsetnext - 6) = AddError(rgb(offsetnext - 6), (2 * newpixel))
                     End If
                     rgb(offsetnext) = AddError(rgb(offsetnext), (8 * newpixel))
 
