@@ -217,125 +217,128 @@ Partial Public Class frm_Main
             Dim xmlrSettings = New XmlTextReader(OpenFileDialog.FileName)
             ' No external resources, such as a DTD, are fetched while reading the project file.
             xmlrSettings.XmlResolver = Nothing
-            While xmlrSettings.Read() And (Not errflag)
-                Select Case xmlrSettings.NodeType
-                    Case XmlNodeType.Element
+            Try
+                While xmlrSettings.Read() And (Not errflag)
+                    Select Case xmlrSettings.NodeType
+                        Case XmlNodeType.Element
 
-                        ' ReadInnerXml, and ReadElementContentAsString (which unescapes the text
-                        ' fields), move the reader off this element. The later If tests in
-                        ' this pass then see the following whitespace node, whose empty name
-                        ' matches none of them.
-                        If xmlrSettings.Name = "Datapath" Then
-                            txt_ProjectDataPath.Text = xmlrSettings.ReadElementContentAsString
-                        End If
-                        If xmlrSettings.Name = "Series" Then
-                            txt_series.Text = xmlrSettings.ReadElementContentAsString
-                        End If
-                        If xmlrSettings.Name = "Title" Then
-                            txt_title.Text = xmlrSettings.ReadElementContentAsString
-                        End If
-                        If xmlrSettings.Name = "Author" Then
-                            txt_author.Text = xmlrSettings.ReadElementContentAsString
-                        End If
-                        If xmlrSettings.Name = "Illustrator" Then
-                            txt_illustrator.Text = xmlrSettings.ReadElementContentAsString
-                        End If
-                        If xmlrSettings.Name = "Buildby" Then
-                            txt_buildby.Text = xmlrSettings.ReadElementContentAsString
-                        End If
-                        If xmlrSettings.Name = "Playerfilename" Then
-                            txt_PlayerFilename.Text = xmlrSettings.ReadElementContentAsString
-                        End If
-                        If xmlrSettings.Name = "Max_duration" Then
-                            cmb_Duration.SelectedIndex = Val(xmlrSettings.ReadInnerXml.ToString)
-                        End If
-                        If xmlrSettings.Name = "PlayerEnable" Then
-                            If xmlrSettings.ReadInnerXml.ToString = "True" Then
-                                chk_AddPlayerToOutput.Checked = True
-                            Else
-                                chk_AddPlayerToOutput.Checked = False
+                            ' ReadInnerXml, and ReadElementContentAsString (which unescapes the text
+                            ' fields), move the reader off this element. The later If tests in
+                            ' this pass then see the following whitespace node, whose empty name
+                            ' matches none of them.
+                            If xmlrSettings.Name = "Datapath" Then
+                                txt_ProjectDataPath.Text = xmlrSettings.ReadElementContentAsString
                             End If
-                        End If
-                        If xmlrSettings.Name = "CompressEnable" Then
-                            If xmlrSettings.ReadInnerXml.ToString = "True" Then
-                                chk_CompressLoaderFile.Checked = True
-                            Else
-                                chk_CompressLoaderFile.Checked = False
+                            If xmlrSettings.Name = "Series" Then
+                                txt_series.Text = xmlrSettings.ReadElementContentAsString
                             End If
-                        End If
-                        If xmlrSettings.Name = "FastloaderEnable" Then
-                            ' This relies on VB's implicit String-to-Boolean conversion. "True"
-                            ' and "False", as written by Boolean.ToString in Save_projectsettings,
-                            ' convert; any other text raises an exception.
-                            If xmlrSettings.ReadInnerXml.ToString Then
-                                chk_UseFastloader.Checked = True
-                            Else
-                                chk_UseFastloader.Checked = False
+                            If xmlrSettings.Name = "Title" Then
+                                txt_title.Text = xmlrSettings.ReadElementContentAsString
                             End If
-                        End If
-                        If xmlrSettings.Name = "SafeZoneEnable" Then
-                            If xmlrSettings.ReadInnerXml.ToString Then
-                                chk_AddSafeZone.Checked = True
-                            Else
-                                chk_AddSafeZone.Checked = False
+                            If xmlrSettings.Name = "Author" Then
+                                txt_author.Text = xmlrSettings.ReadElementContentAsString
                             End If
-                        End If
-
-                        If xmlrSettings.Name = "Frames" Then
-                            txt_totalframes.Text = xmlrSettings.ReadInnerXml.ToString
-                            ' The arrays are sized only when Frames is read, so Frames must come
-                            ' before any Frame element. Save_projectsettings keeps this order by
-                            ' writing it inside Info.
-                            Redim_ProjectArrays(Val(txt_totalframes.Text))
-                        End If
-
-                        If xmlrSettings.Name = "ID" Then
-                            ' The ID sets the array index for all frame fields read after it. Any
-                            ' field that comes before the first ID goes to index 0.
-                            current_id = Val(xmlrSettings.ReadInnerXml.ToString)
-                            ' IDs above the frame count stop the loop on its next test. With And,
-                            ' Read is still called once more before the loop exits.
-                            If current_id > Val(txt_totalframes.Text) Then
-                                errflag = True
-                                MsgBox("A frame with an ID (" & current_id & ") greater than the total number of frames (" & txt_totalframes.Text & ") was found, import is aborted." & vbNewLine & "Please check file consistency.")
+                            If xmlrSettings.Name = "Illustrator" Then
+                                txt_illustrator.Text = xmlrSettings.ReadElementContentAsString
                             End If
-                        End If
+                            If xmlrSettings.Name = "Buildby" Then
+                                txt_buildby.Text = xmlrSettings.ReadElementContentAsString
+                            End If
+                            If xmlrSettings.Name = "Playerfilename" Then
+                                txt_PlayerFilename.Text = xmlrSettings.ReadElementContentAsString
+                            End If
+                            If xmlrSettings.Name = "Max_duration" Then
+                                cmb_Duration.SelectedIndex = Val(xmlrSettings.ReadInnerXml.ToString)
+                            End If
+                            If xmlrSettings.Name = "PlayerEnable" Then
+                                If xmlrSettings.ReadInnerXml.ToString = "True" Then
+                                    chk_AddPlayerToOutput.Checked = True
+                                Else
+                                    chk_AddPlayerToOutput.Checked = False
+                                End If
+                            End If
+                            If xmlrSettings.Name = "CompressEnable" Then
+                                If xmlrSettings.ReadInnerXml.ToString = "True" Then
+                                    chk_CompressLoaderFile.Checked = True
+                                Else
+                                    chk_CompressLoaderFile.Checked = False
+                                End If
+                            End If
+                            If xmlrSettings.Name = "FastloaderEnable" Then
+                                ' This relies on VB's implicit String-to-Boolean conversion. "True"
+                                ' and "False", as written by Boolean.ToString in Save_projectsettings,
+                                ' convert; any other text raises an exception.
+                                If xmlrSettings.ReadInnerXml.ToString Then
+                                    chk_UseFastloader.Checked = True
+                                Else
+                                    chk_UseFastloader.Checked = False
+                                End If
+                            End If
+                            If xmlrSettings.Name = "SafeZoneEnable" Then
+                                If xmlrSettings.ReadInnerXml.ToString Then
+                                    chk_AddSafeZone.Checked = True
+                                Else
+                                    chk_AddSafeZone.Checked = False
+                                End If
+                            End If
 
-                        If xmlrSettings.Name = "Image" Then
-                            frame_imagefilename(current_id) = xmlrSettings.ReadElementContentAsString
-                        End If
-                        If xmlrSettings.Name = "Contrast" Then
-                            frame_contrast(current_id) = Val(xmlrSettings.ReadInnerXml.ToString)
-                        End If
-                        If xmlrSettings.Name = "Brightness" Then
-                            frame_brightness(current_id) = Val(xmlrSettings.ReadInnerXml.ToString)
-                        End If
-                        If xmlrSettings.Name = "Thresshold" Then
-                            frame_thresshold(current_id) = Val(xmlrSettings.ReadInnerXml.ToString)
-                        End If
+                            If xmlrSettings.Name = "Frames" Then
+                                txt_totalframes.Text = xmlrSettings.ReadInnerXml.ToString
+                                ' The arrays are sized only when Frames is read, so Frames must come
+                                ' before any Frame element. Save_projectsettings keeps this order by
+                                ' writing it inside Info.
+                                Redim_ProjectArrays(Val(txt_totalframes.Text))
+                            End If
 
-                        If xmlrSettings.Name = "Advance" Then
-                            frame_advance(current_id) = Val(xmlrSettings.ReadInnerXml.ToString)
-                        End If
-                        If xmlrSettings.Name = "Align" Then
-                            frame_align(current_id) = Val(xmlrSettings.ReadInnerXml.ToString)
-                        End If
+                            If xmlrSettings.Name = "ID" Then
+                                ' The ID sets the array index for all frame fields read after it. Any
+                                ' field that comes before the first ID goes to index 0.
+                                current_id = Val(xmlrSettings.ReadInnerXml.ToString)
+                                ' IDs above the frame count stop the loop on its next test. With And,
+                                ' Read is still called once more before the loop exits.
+                                If current_id > Val(txt_totalframes.Text) Then
+                                    errflag = True
+                                    MsgBox("A frame with an ID (" & current_id & ") greater than the total number of frames (" & txt_totalframes.Text & ") was found, import is aborted." & vbNewLine & "Please check file consistency.")
+                                End If
+                            End If
 
-                        If xmlrSettings.Name = "Subtitle_A1" Then
-                            frame_text_A1(current_id) = xmlrSettings.ReadElementContentAsString
-                        End If
-                        If xmlrSettings.Name = "Subtitle_A2" Then
-                            frame_text_A2(current_id) = xmlrSettings.ReadElementContentAsString
-                        End If
-                        If xmlrSettings.Name = "Subtitle_B1" Then
-                            frame_text_B1(current_id) = xmlrSettings.ReadElementContentAsString
-                        End If
-                        If xmlrSettings.Name = "Subtitle_B2" Then
-                            frame_text_B2(current_id) = xmlrSettings.ReadElementContentAsString
-                        End If
-                End Select
-            End While
-            xmlrSettings.Close()
+                            If xmlrSettings.Name = "Image" Then
+                                frame_imagefilename(current_id) = xmlrSettings.ReadElementContentAsString
+                            End If
+                            If xmlrSettings.Name = "Contrast" Then
+                                frame_contrast(current_id) = Val(xmlrSettings.ReadInnerXml.ToString)
+                            End If
+                            If xmlrSettings.Name = "Brightness" Then
+                                frame_brightness(current_id) = Val(xmlrSettings.ReadInnerXml.ToString)
+                            End If
+                            If xmlrSettings.Name = "Thresshold" Then
+                                frame_thresshold(current_id) = Val(xmlrSettings.ReadInnerXml.ToString)
+                            End If
+
+                            If xmlrSettings.Name = "Advance" Then
+                                frame_advance(current_id) = Val(xmlrSettings.ReadInnerXml.ToString)
+                            End If
+                            If xmlrSettings.Name = "Align" Then
+                                frame_align(current_id) = Val(xmlrSettings.ReadInnerXml.ToString)
+                            End If
+
+                            If xmlrSettings.Name = "Subtitle_A1" Then
+                                frame_text_A1(current_id) = xmlrSettings.ReadElementContentAsString
+                            End If
+                            If xmlrSettings.Name = "Subtitle_A2" Then
+                                frame_text_A2(current_id) = xmlrSettings.ReadElementContentAsString
+                            End If
+                            If xmlrSettings.Name = "Subtitle_B1" Then
+                                frame_text_B1(current_id) = xmlrSettings.ReadElementContentAsString
+                            End If
+                            If xmlrSettings.Name = "Subtitle_B2" Then
+                                frame_text_B2(current_id) = xmlrSettings.ReadElementContentAsString
+                            End If
+                    End Select
+                End While
+            Finally
+                xmlrSettings.Close()
+            End Try
 
             If Not My.Computer.FileSystem.DirectoryExists(txt_ProjectDataPath.Text) Then
                 'try again in the same folder as the projectfile was opened.. 
@@ -540,8 +543,8 @@ Partial Public Class frm_Main
                         Case 2
                             'do nothing here
                         Case 0
-                            ' For left-aligned images, only the fixed 8 follows the image.
-                            ' Right-aligned images get nothing after them.
+                            ' Item 0, "Right" (each frame right after the one before, as in a
+                            ' strip), gets only the fixed 8 after the image; Tight (2) gets nothing.
                             clsStripStream.Separator(SaveFileDialog.FileName, 8)
                         Case 1
                             ' For centred images, the right gap is the same half plus 8. A 200
