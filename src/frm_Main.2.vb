@@ -75,12 +75,12 @@ Partial Public Class frm_Main
         If numberofframes > 0 Then
             Dim i As Int64
             For i = 0 To numberofframes
-                frame_imagefilename(numctrl_currentframe.Value) = "-undefined-"
-                frame_contrast(numctrl_currentframe.Value) = default_contrast
-                frame_brightness(numctrl_currentframe.Value) = 0
-                frame_thresshold(numctrl_currentframe.Value) = default_thresshold
-                frame_advance(numctrl_currentframe.Value) = 0
-                frame_align(numctrl_currentframe.Value) = 0
+                frame_imagefilename(i) = "-undefined-"
+                frame_contrast(i) = default_contrast
+                frame_brightness(i) = 0
+                frame_thresshold(i) = default_thresshold
+                frame_advance(i) = 0
+                frame_align(i) = 0
                 frame_text_A1(i) = ""
                 frame_text_A2(i) = ""
                 frame_text_B1(i) = ""
@@ -120,7 +120,7 @@ Partial Public Class frm_Main
             ' The stream is closed right after reading, so the file is not held open while the
             ' frame is shown.
             Dim fs As New System.IO.FileStream(fullfilename, IO.FileMode.Open, IO.FileAccess.Read)
-            SourceImage = Image.FromStream(fs)
+            SourceImage = New Bitmap(Image.FromStream(fs))
             fs.Close()
             txt_ImageFilename.Text = System.IO.Path.GetFileNameWithoutExtension(fullfilename)
             Load_image = True
@@ -199,7 +199,7 @@ Partial Public Class frm_Main
             Dim fullfilename As String = txt_ProjectDataPath.Text & "\" & frame_imagefilename(frame_ID - 3)
             If My.Computer.FileSystem.FileExists(fullfilename) Then
                 Dim fs As New System.IO.FileStream(fullfilename, IO.FileMode.Open, IO.FileAccess.Read)
-                pic_overview_n3.Image = Image.FromStream(fs)
+                pic_overview_n3.Image = New Bitmap(Image.FromStream(fs))
                 fs.Close()
             End If
         Else
@@ -212,7 +212,7 @@ Partial Public Class frm_Main
             Dim fullfilename As String = txt_ProjectDataPath.Text & "\" & frame_imagefilename(frame_ID - 2)
             If My.Computer.FileSystem.FileExists(fullfilename) Then
                 Dim fs As New System.IO.FileStream(fullfilename, IO.FileMode.Open, IO.FileAccess.Read)
-                pic_overview_n2.Image = Image.FromStream(fs)
+                pic_overview_n2.Image = New Bitmap(Image.FromStream(fs))
                 fs.Close()
             End If
         Else
@@ -225,7 +225,7 @@ Partial Public Class frm_Main
             Dim fullfilename As String = txt_ProjectDataPath.Text & "\" & frame_imagefilename(frame_ID - 1)
             If My.Computer.FileSystem.FileExists(fullfilename) Then
                 Dim fs As New System.IO.FileStream(fullfilename, IO.FileMode.Open, IO.FileAccess.Read)
-                pic_overview_n1.Image = Image.FromStream(fs)
+                pic_overview_n1.Image = New Bitmap(Image.FromStream(fs))
                 fs.Close()
             End If
         Else
@@ -240,7 +240,7 @@ Partial Public Class frm_Main
             Dim fullfilename As String = txt_ProjectDataPath.Text & "\" & frame_imagefilename(frame_ID + 1)
             If My.Computer.FileSystem.FileExists(fullfilename) Then
                 Dim fs As New System.IO.FileStream(fullfilename, IO.FileMode.Open, IO.FileAccess.Read)
-                pic_overview_1.Image = Image.FromStream(fs)
+                pic_overview_1.Image = New Bitmap(Image.FromStream(fs))
                 fs.Close()
             End If
         Else
@@ -253,7 +253,7 @@ Partial Public Class frm_Main
             Dim fullfilename As String = txt_ProjectDataPath.Text & "\" & frame_imagefilename(frame_ID + 2)
             If My.Computer.FileSystem.FileExists(fullfilename) Then
                 Dim fs As New System.IO.FileStream(fullfilename, IO.FileMode.Open, IO.FileAccess.Read)
-                pic_overview_2.Image = Image.FromStream(fs)
+                pic_overview_2.Image = New Bitmap(Image.FromStream(fs))
                 fs.Close()
             End If
         Else
@@ -266,7 +266,7 @@ Partial Public Class frm_Main
             Dim fullfilename As String = txt_ProjectDataPath.Text & "\" & frame_imagefilename(frame_ID + 3)
             If My.Computer.FileSystem.FileExists(fullfilename) Then
                 Dim fs As New System.IO.FileStream(fullfilename, IO.FileMode.Open, IO.FileAccess.Read)
-                pic_overview_3.Image = Image.FromStream(fs)
+                pic_overview_3.Image = New Bitmap(Image.FromStream(fs))
                 fs.Close()
             End If
         Else
@@ -364,32 +364,35 @@ Partial Public Class frm_Main
         Next j
 
         Dim fs As New IO.FileStream(Filename, IO.FileMode.Create)
-        Dim x As Integer, y As Integer, b As Byte
-        Dim ix As Integer, iy As Integer
-        ' Bands stop at Height-8, so a partial bottom band is dropped. For example, with height
-        ' 100 the last band starts at row 88 and rows 96-99 are not written. Cells stop at
-        ' Width-8 in the same way.
-        For y = 0 To bmp.Height - 7 - 1 Step 8
-            For x = 0 To bmp.Width - 7 - 1 Step 8
-                For iy = 0 To 7 Step +1
-                    b = 0
-                    For ix = 0 To 7
-                        ' Shifting before adding puts the first pixel in the high bit. Pixels
-                        ' 255,0,0,0,0,0,0,255 give binary 10000001 = 129.
-                        b = b * 2
-                        i = x + (y * bmp.Width) + (iy * bmp.Width) + ix
-                        ' Only pure white (255) sets a bit, and any other value counts as 0.
-                        If unpackedimage(i) = 255 Then b = b + 1
-                    Next ix
-                    fs.WriteByte(b)
-                Next iy
-            Next x
-        Next y
-        fs.Close()
+        Try
+            Dim x As Integer, y As Integer, b As Byte
+            Dim ix As Integer, iy As Integer
+            ' Bands stop at Height-8, so a partial bottom band is dropped. For example, with height
+            ' 100 the last band starts at row 88 and rows 96-99 are not written. Cells stop at
+            ' Width-8 in the same way.
+            For y = 0 To bmp.Height - 7 - 1 Step 8
+                For x = 0 To bmp.Width - 7 - 1 Step 8
+                    For iy = 0 To 7 Step +1
+                        b = 0
+                        For ix = 0 To 7
+                            ' Shifting before adding puts the first pixel in the high bit. Pixels
+                            ' 255,0,0,0,0,0,0,255 give binary 10000001 = 129.
+                            b = b * 2
+                            i = x + (y * bmp.Width) + (iy * bmp.Width) + ix
+                            ' Only pure white (255) sets a bit, and any other value counts as 0.
+                            If unpackedimage(i) = 255 Then b = b + 1
+                        Next ix
+                        fs.WriteByte(b)
+                    Next iy
+                Next x
+            Next y
+        Finally
+            fs.Close()
 
-        ' Unlocked only after the file is closed, because the copied bytes are all that the loop
-        ' reads.
-        bmp.UnlockBits(bmpData)
+            ' Unlocked only after the file is closed, because the copied bytes are all that the loop
+            ' reads.
+            bmp.UnlockBits(bmpData)
+        End Try
     End Sub
 
     Private Sub Clear_project()
