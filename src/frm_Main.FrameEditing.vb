@@ -35,16 +35,16 @@ Partial Public Class frm_Main
             frame_advance(a) = frame_advance(a - 1)
             frame_align(a) = frame_align(a - 1)
         Next
-        frame_text_A1(numctrl_currentframe.Value) = ""
-        frame_text_A2(numctrl_currentframe.Value) = ""
-        frame_text_B1(numctrl_currentframe.Value) = ""
-        frame_text_B2(numctrl_currentframe.Value) = ""
-        frame_imagefilename(numctrl_currentframe.Value) = "-undefined-"
+        frame_text_A1(numctrl_currentframe.Value) = default_subtitle_text_1
+        frame_text_A2(numctrl_currentframe.Value) = default_subtitle_text_2
+        frame_text_B1(numctrl_currentframe.Value) = default_subtitle_text_1
+        frame_text_B2(numctrl_currentframe.Value) = default_subtitle_text_2
+        frame_imagefilename(numctrl_currentframe.Value) = default_imagefilename
         frame_contrast(numctrl_currentframe.Value) = default_contrast
-        frame_brightness(numctrl_currentframe.Value) = 0
+        frame_brightness(numctrl_currentframe.Value) = default_brightness
         frame_thresshold(numctrl_currentframe.Value) = default_thresshold
-        frame_advance(numctrl_currentframe.Value) = 0
-        frame_align(numctrl_currentframe.Value) = 0
+        frame_advance(numctrl_currentframe.Value) = default_advance
+        frame_align(numctrl_currentframe.Value) = default_align
         ' Value is left unchanged, so after this the counter shows the new blank frame.
         numctrl_currentframe.Maximum = Val(txt_totalframes.Text)
         Load_image(numctrl_currentframe.Value)
@@ -74,16 +74,16 @@ Partial Public Class frm_Main
             frame_advance(a) = frame_advance(a - 1)
             frame_align(a) = frame_align(a - 1)
         Next
-        frame_text_A1(numctrl_currentframe.Value + 1) = ""
-        frame_text_A2(numctrl_currentframe.Value + 1) = ""
-        frame_text_B1(numctrl_currentframe.Value + 1) = ""
-        frame_text_B2(numctrl_currentframe.Value + 1) = ""
-        frame_imagefilename(numctrl_currentframe.Value + 1) = "-undefined-"
+        frame_text_A1(numctrl_currentframe.Value + 1) = default_subtitle_text_1
+        frame_text_A2(numctrl_currentframe.Value + 1) = default_subtitle_text_2
+        frame_text_B1(numctrl_currentframe.Value + 1) = default_subtitle_text_1
+        frame_text_B2(numctrl_currentframe.Value + 1) = default_subtitle_text_2
+        frame_imagefilename(numctrl_currentframe.Value + 1) = default_imagefilename
         frame_contrast(numctrl_currentframe.Value + 1) = default_contrast
-        frame_brightness(numctrl_currentframe.Value + 1) = 0
+        frame_brightness(numctrl_currentframe.Value + 1) = default_brightness
         frame_thresshold(numctrl_currentframe.Value + 1) = default_thresshold
-        frame_advance(numctrl_currentframe.Value + 1) = 0
-        frame_align(numctrl_currentframe.Value + 1) = 0
+        frame_advance(numctrl_currentframe.Value + 1) = default_advance
+        frame_align(numctrl_currentframe.Value + 1) = default_align
         ' Maximum must be raised first, because NumericUpDown throws when Value is set above
         ' Maximum.
         numctrl_currentframe.Maximum = Val(txt_totalframes.Text)
@@ -185,7 +185,7 @@ Partial Public Class frm_Main
     ''' </summary>
     Private Sub btn_default_Click(sender As Object, e As EventArgs) Handles btn_default.Click
         trk_Contrast.Value = default_contrast
-        trk_Brightness.Value = 0
+        trk_Brightness.Value = default_brightness
         trk_Thresshold.Value = default_thresshold
         frame_contrast(numctrl_currentframe.Value) = trk_Contrast.Value
         frame_brightness(numctrl_currentframe.Value) = trk_Brightness.Value

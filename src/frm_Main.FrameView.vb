@@ -47,44 +47,44 @@ Partial Public Class frm_Main
     ''' of at least numberofframes.
     ''' </summary>
     Private Sub Set_defaultvalues(ByVal numberofframes As Int64)
-        txt_series.Text = "-undefined-"
-        txt_title.Text = "-undefined-"
-        txt_author.Text = "-undefined-"
-        txt_illustrator.Text = "-undefined-"
-        txt_buildby.Text = "-undefined-"
-        txt_subtitle_A1.Text = ""
-        txt_subtitle_A2.Text = ""
-        txt_subtitle_B1.Text = ""
-        txt_subtitle_B2.Text = ""
-        cmb_ImageAdvance.SelectedIndex = 0
-        cmb_ImageAlign.SelectedIndex = 0
+        txt_series.Text = default_series
+        txt_title.Text = default_title
+        txt_author.Text = default_author
+        txt_illustrator.Text = default_illustrator
+        txt_buildby.Text = default_build_by
+        txt_subtitle_A1.Text = default_subtitle_text_1
+        txt_subtitle_A2.Text = default_subtitle_text_2
+        txt_subtitle_B1.Text = default_subtitle_text_1
+        txt_subtitle_B2.Text = default_subtitle_text_2
+        cmb_ImageAdvance.SelectedIndex = default_advance
+        cmb_ImageAlign.SelectedIndex = default_align
         cmb_Duration.SelectedIndex = 0
-        chk_AddPlayerToOutput.Checked = False
-        chk_CompressLoaderFile.Checked = True
-        chk_UseFastloader.Checked = True
-        chk_AddSafeZone.Checked = True
-        txt_ImageFilename.Text = "-undefined-"
+        chk_AddPlayerToOutput.Checked = default_AddPlayerToOutput
+        chk_CompressLoaderFile.Checked = default_CompressLoaderFile
+        chk_UseFastloader.Checked = default_UseFastloader
+        chk_AddSafeZone.Checked = default_AddSafeZone
+        txt_ImageFilename.Text = default_imagefilename
         ' Values outside a trackbar's Minimum/Maximum throw, so the defaults must lie in range.
         trk_Contrast.Value = default_contrast
-        trk_Brightness.Value = 0
+        trk_Brightness.Value = default_brightness
         trk_Thresshold.Value = default_thresshold
 
-        cmb_ImageAdvance.SelectedIndex = 0
-        cmb_ImageAlign.SelectedIndex = 0
+        cmb_ImageAdvance.SelectedIndex = default_advance
+        cmb_ImageAlign.SelectedIndex = default_align
 
         If numberofframes > 0 Then
             Dim i As Int64
             For i = 0 To numberofframes
-                frame_imagefilename(i) = "-undefined-"
+                frame_imagefilename(i) = default_imagefilename
                 frame_contrast(i) = default_contrast
-                frame_brightness(i) = 0
+                frame_brightness(i) = default_brightness
                 frame_thresshold(i) = default_thresshold
-                frame_advance(i) = 0
-                frame_align(i) = 0
-                frame_text_A1(i) = ""
-                frame_text_A2(i) = ""
-                frame_text_B1(i) = ""
-                frame_text_B2(i) = ""
+                frame_advance(i) = default_advance
+                frame_align(i) = default_align
+                frame_text_A1(i) = default_subtitle_text_1
+                frame_text_A2(i) = default_subtitle_text_2
+                frame_text_B1(i) = default_subtitle_text_1
+                frame_text_B2(i) = default_subtitle_text_2
             Next i
         End If
     End Sub
