@@ -85,7 +85,6 @@ Public Class cls_ImageConversion
         Dim cnt2 As Integer
         Dim offset As Integer
         Dim newpixel As Double
-        Dim c As Integer
         Dim temp As Byte
         Dim offsetnext As Integer
 
@@ -98,7 +97,6 @@ Public Class cls_ImageConversion
         Dim bright As Byte
         bright = 128
 
-        Dim errormatrix(8) As Integer
         System.Runtime.InteropServices.Marshal.Copy(Scan0, rgb, 0, bound)
         For cnt = 0 To bmp.Height - 1
             For cnt2 = 0 To bmp.Width - 1
@@ -106,7 +104,6 @@ Public Class cls_ImageConversion
                 ' Only the blue byte is read and receives error, since ToGrayscale left all three
                 ' bytes of each pixel equal.
                 temp = rgb(offset)
-                c = ((cnt2 \ 8) + ((cnt \ 8) * (bmp.Width / 8)))
 
                 If rgb(offset) >= bright Then
                     rgb(offset + 2) = 255

@@ -109,8 +109,7 @@ Partial Public Class frm_Main
             Exit Sub
         End If
 
-        Dim loadresult As Boolean
-        loadresult = Load_image(numctrl_currentframe.Value)
+        Load_image(numctrl_currentframe.Value)
     End Sub
 
     Private Function Load_image(ByVal frame_ID As Integer) As Boolean

@@ -407,14 +407,10 @@ Partial Public Class frm_Main
         Dim imagefound As Boolean
 
         Dim frm_ProgressBar As New frm_ProgressBar()
-        Dim frameadvance_active As Boolean = True
         Dim includePlayer As Boolean = False
-        Dim retval As Boolean = False
         Dim newprocess As New Process
 
         Dim playloaderparams As String
-        Dim src_turboloadfile1 As String
-        Dim src_turboloadfile2 As String
         Dim safezoneflag As String
 
         ' The player file is read from the project data folder.
