@@ -89,25 +89,25 @@ Partial Public Class frm_Main
             .WriteStartElement("Info")
 
             .WriteStartElement("Datapath")
-            .WriteString(txt_ProjectDataPath.Text.ToString)  ' The foldername (or relative path) where the project datafiles are located (original frames and frame-settings)
+            .WriteString(txt_ProjectDataPath.Text)  ' The foldername (or relative path) where the project datafiles are located (original frames and frame-settings)
             .WriteEndElement()
             .WriteStartElement("Series")
-            .WriteString(txt_series.Text.ToString) 'The series name of the stripstream story
+            .WriteString(txt_series.Text) 'The series name of the stripstream story
             .WriteEndElement()
             .WriteStartElement("Title")
-            .WriteString(txt_title.Text.ToString) 'The specific title for this stripstream episode
+            .WriteString(txt_title.Text) 'The specific title for this stripstream episode
             .WriteEndElement()
             .WriteStartElement("Author")
-            .WriteString(txt_author.Text.ToString) 'The author of this story
+            .WriteString(txt_author.Text) 'The author of this story
             .WriteEndElement()
             .WriteStartElement("Illustrator")
-            .WriteString(txt_illustrator.Text.ToString) 'The illustrator of this story
+            .WriteString(txt_illustrator.Text) 'The illustrator of this story
             .WriteEndElement()
             .WriteStartElement("Buildby")
-            .WriteString(txt_buildby.Text.ToString) 'The person or number that has build this tap-file
+            .WriteString(txt_buildby.Text) 'The person or number that has build this tap-file
             .WriteEndElement()
             .WriteStartElement("Playerfilename")
-            .WriteString(txt_PlayerFilename.Text.ToString) 'The filename of the player
+            .WriteString(txt_PlayerFilename.Text) 'The filename of the player
             .WriteEndElement()
             .WriteStartElement("Max_duration")
             ' The combobox index is stored, not its text, and loading assigns it back to
@@ -131,7 +131,7 @@ Partial Public Class frm_Main
 
             .WriteStartElement("Frames")
 
-            .WriteString(txt_totalframes.Text.ToString) 'The total number of frames in the StripStream.
+            .WriteString(txt_totalframes.Text) 'The total number of frames in the StripStream.
             .WriteEndElement()
             ' This closes Info. Frame elements follow as siblings inside Project, which
             ' WriteEndDocument closes.
@@ -248,17 +248,17 @@ Partial Public Class frm_Main
                                 txt_PlayerFilename.Text = xmlrSettings.ReadElementContentAsString
                             End If
                             If xmlrSettings.Name = "Max_duration" Then
-                                cmb_Duration.SelectedIndex = Val(xmlrSettings.ReadInnerXml.ToString)
+                                cmb_Duration.SelectedIndex = Val(xmlrSettings.ReadInnerXml)
                             End If
                             If xmlrSettings.Name = "PlayerEnable" Then
-                                If xmlrSettings.ReadInnerXml.ToString = "True" Then
+                                If xmlrSettings.ReadInnerXml = "True" Then
                                     chk_AddPlayerToOutput.Checked = True
                                 Else
                                     chk_AddPlayerToOutput.Checked = False
                                 End If
                             End If
                             If xmlrSettings.Name = "CompressEnable" Then
-                                If xmlrSettings.ReadInnerXml.ToString = "True" Then
+                                If xmlrSettings.ReadInnerXml = "True" Then
                                     chk_CompressLoaderFile.Checked = True
                                 Else
                                     chk_CompressLoaderFile.Checked = False
@@ -268,14 +268,14 @@ Partial Public Class frm_Main
                                 ' This relies on VB's implicit String-to-Boolean conversion. "True"
                                 ' and "False", as written by Boolean.ToString in Save_projectsettings,
                                 ' convert; any other text raises an exception.
-                                If xmlrSettings.ReadInnerXml.ToString Then
+                                If xmlrSettings.ReadInnerXml Then
                                     chk_UseFastloader.Checked = True
                                 Else
                                     chk_UseFastloader.Checked = False
                                 End If
                             End If
                             If xmlrSettings.Name = "SafeZoneEnable" Then
-                                If xmlrSettings.ReadInnerXml.ToString Then
+                                If xmlrSettings.ReadInnerXml Then
                                     chk_AddSafeZone.Checked = True
                                 Else
                                     chk_AddSafeZone.Checked = False
@@ -283,7 +283,7 @@ Partial Public Class frm_Main
                             End If
 
                             If xmlrSettings.Name = "Frames" Then
-                                txt_totalframes.Text = xmlrSettings.ReadInnerXml.ToString
+                                txt_totalframes.Text = xmlrSettings.ReadInnerXml
                                 ' The arrays are sized only when Frames is read, so Frames must come
                                 ' before any Frame element. Save_projectsettings keeps this order by
                                 ' writing it inside Info.
@@ -293,7 +293,7 @@ Partial Public Class frm_Main
                             If xmlrSettings.Name = "ID" Then
                                 ' The ID sets the array index for all frame fields read after it. Any
                                 ' field that comes before the first ID goes to index 0.
-                                current_id = Val(xmlrSettings.ReadInnerXml.ToString)
+                                current_id = Val(xmlrSettings.ReadInnerXml)
                                 ' IDs above the frame count stop the loop on its next test. With And,
                                 ' Read is still called once more before the loop exits.
                                 If current_id > Val(txt_totalframes.Text) Then
@@ -306,20 +306,20 @@ Partial Public Class frm_Main
                                 frame_imagefilename(current_id) = xmlrSettings.ReadElementContentAsString
                             End If
                             If xmlrSettings.Name = "Contrast" Then
-                                frame_contrast(current_id) = Val(xmlrSettings.ReadInnerXml.ToString)
+                                frame_contrast(current_id) = Val(xmlrSettings.ReadInnerXml)
                             End If
                             If xmlrSettings.Name = "Brightness" Then
-                                frame_brightness(current_id) = Val(xmlrSettings.ReadInnerXml.ToString)
+                                frame_brightness(current_id) = Val(xmlrSettings.ReadInnerXml)
                             End If
                             If xmlrSettings.Name = "Thresshold" Then
-                                frame_thresshold(current_id) = Val(xmlrSettings.ReadInnerXml.ToString)
+                                frame_thresshold(current_id) = Val(xmlrSettings.ReadInnerXml)
                             End If
 
                             If xmlrSettings.Name = "Advance" Then
-                                frame_advance(current_id) = Val(xmlrSettings.ReadInnerXml.ToString)
+                                frame_advance(current_id) = Val(xmlrSettings.ReadInnerXml)
                             End If
                             If xmlrSettings.Name = "Align" Then
-                                frame_align(current_id) = Val(xmlrSettings.ReadInnerXml.ToString)
+                                frame_align(current_id) = Val(xmlrSettings.ReadInnerXml)
                             End If
 
                             If xmlrSettings.Name = "Subtitle_A1" Then
