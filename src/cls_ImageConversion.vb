@@ -84,8 +84,8 @@ Public Class cls_ImageConversion
         Dim cnt As Integer
         Dim cnt2 As Integer
         Dim offset As Integer
-        Dim newpixel As Double
-        Dim temp As Byte
+        Dim pixelerror As Double
+        Dim oldgray As Byte
         Dim offsetnext As Integer
 
         Dim bmpData As Drawing.Imaging.BitmapData = bmp.LockBits(New Rectangle(0, 0, bmp.Width, bmp.Height), Drawing.Imaging.ImageLockMode.ReadWrite, Drawing.Imaging.PixelFormat.Format24bppRgb)
@@ -103,7 +103,7 @@ Public Class cls_ImageConversion
                 offset = cnt * bmpData.Stride + cnt2 * 3
                 ' Only the blue byte is read and receives error, since ToGrayscale left all three
                 ' bytes of each pixel equal.
-                temp = rgb(offset)
+                oldgray = rgb(offset)
 
                 If rgb(offset) >= bright Then
                     rgb(offset + 2) = 255
@@ -118,13 +118,13 @@ Public Class cls_ImageConversion
                 ' Error is original grey minus the output (0 or 255), divided by DitherHardness/2
                 ' + 16. The weights below total 32, so hardness 32 gives divisor 32 and passes on
                 ' the whole error. Hardness 0 gives 16 and doubles it; higher values pass on less.
-                newpixel = (Convert.ToInt16(temp) - Convert.ToInt16(rgb(offset))) / (DitherHardness / 2 + 16)
+                pixelerror = (Convert.ToInt16(oldgray) - Convert.ToInt16(rgb(offset))) / (DitherHardness / 2 + 16)
 
                 ' Both right-hand neighbours must lie in the same row, so the last two columns
                 ' pass nothing to the right.
                 If (cnt2 + 1 <= (bmp.Width - 2)) Then
-                    rgb(offset + 3) = AddError(rgb(offset + 3), (8 * newpixel))
-                    rgb(offset + 6) = AddError(rgb(offset + 6), (4 * newpixel))
+                    rgb(offset + 3) = AddError(rgb(offset + 3), (8 * pixelerror))
+                    rgb(offset + 6) = AddError(rgb(offset + 6), (4 * pixelerror))
                 End If
 
                 If (cnt + 1 <= bmp.Height - 1) Then
@@ -132,14 +132,14 @@ Public Class cls_ImageConversion
                     offsetnext = offset + bmpData.Stride
 
                     If (cnt2 - 2) >= 0 Then
-                        rgb(offsetnext - 3) = AddError(rgb(offsetnext - 3), (4 * newpixel))
-                        rgb(offsetnext - 6) = AddError(rgb(offsetnext - 6), (2 * newpixel))
+                        rgb(offsetnext - 3) = AddError(rgb(offsetnext - 3), (4 * pixelerror))
+                        rgb(offsetnext - 6) = AddError(rgb(offsetnext - 6), (2 * pixelerror))
                     End If
-                    rgb(offsetnext) = AddError(rgb(offsetnext), (8 * newpixel))
+                    rgb(offsetnext) = AddError(rgb(offsetnext), (8 * pixelerror))
 
                     If (cnt2 + 2) <= bmp.Width - 1 Then
-                        rgb(offsetnext + 3) = AddError(rgb(offsetnext + 3), (4 * newpixel))
-                        rgb(offsetnext + 6) = AddError(rgb(offsetnext + 6), (2 * newpixel))
+                        rgb(offsetnext + 3) = AddError(rgb(offsetnext + 3), (4 * pixelerror))
+                        rgb(offsetnext + 6) = AddError(rgb(offsetnext + 6), (2 * pixelerror))
                     End If
 
                 End If
