@@ -15,8 +15,8 @@ Partial Public Class frm_Main
     Private Sub toolstrip_SaveProjectAs_click(sender As System.Object, e As System.EventArgs) Handles toolstrip_SaveProjectAs.Click
         ' This keeps the old data folder for two uses: it is the copy source, and it is restored
         ' if the new name is refused.
-        Dim temp_datapath As String = txt_ProjectDataPath.Text
-        Dim newstr As String = ""
+        Dim old_datapath As String = txt_ProjectDataPath.Text
+        Dim new_datapath As String = ""
 
         If (project.available = False) Then
             MsgBox("Sorry, there is nothing to save...")
@@ -34,26 +34,26 @@ Partial Public Class frm_Main
         SaveFileDialog.OverwritePrompt = False
         If SaveFileDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
             'get the current path of the old project
-            temp_datapath = txt_ProjectDataPath.Text
+            old_datapath = txt_ProjectDataPath.Text
             'create the new datafolder path and display it
-            newstr = IO.Path.GetDirectoryName(SaveFileDialog.FileName) & "\" & _
+            new_datapath = IO.Path.GetDirectoryName(SaveFileDialog.FileName) & "\" & _
                 IO.Path.GetFileNameWithoutExtension(SaveFileDialog.FileName) & _
                 sst_datafoldernameend
-            txt_ProjectDataPath.Text = newstr
+            txt_ProjectDataPath.Text = new_datapath
             'the new path file needs to be created.
-            If IO.Directory.Exists(newstr) = False And IO.File.Exists(SaveFileDialog.FileName) = False Then
-                IO.Directory.CreateDirectory(newstr)
+            If IO.Directory.Exists(new_datapath) = False And IO.File.Exists(SaveFileDialog.FileName) = False Then
+                IO.Directory.CreateDirectory(new_datapath)
             Else
                 MsgBox("Please select a different name or location. The selected path already contains a stripstream project of a similar name. Overwriting projectfile data is not allowed, if desired, remove or rename the folder manually.")
                 'reset the datapath
-                txt_ProjectDataPath.Text = temp_datapath
+                txt_ProjectDataPath.Text = old_datapath
                 Exit Sub '(this action should not destroy the current open project state)
             End If
             'copy all files without remorse..
             Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
             ' The data is copied before the project file is written, so the Datapath saved in the
             ' new file names a folder that already holds the frames.
-            vb.FileIO.FileSystem.CopyDirectory(temp_datapath, newstr)
+            vb.FileIO.FileSystem.CopyDirectory(old_datapath, new_datapath)
 
             'Set the project pointers relatively fixed...
             project.filename = SaveFileDialog.FileName
@@ -214,86 +214,86 @@ Partial Public Class frm_Main
             project.filename = OpenFileDialog.FileName
 
 
-            Dim xmlrSettings = New XmlTextReader(OpenFileDialog.FileName)
+            Dim xmlprojectreader = New XmlTextReader(OpenFileDialog.FileName)
             ' No external resources, such as a DTD, are fetched while reading the project file.
-            xmlrSettings.XmlResolver = Nothing
+            xmlprojectreader.XmlResolver = Nothing
             Try
-                While xmlrSettings.Read() And (Not errflag)
-                    Select Case xmlrSettings.NodeType
+                While xmlprojectreader.Read() And (Not errflag)
+                    Select Case xmlprojectreader.NodeType
                         Case XmlNodeType.Element
 
                             ' ReadInnerXml, and ReadElementContentAsString (which unescapes the text
                             ' fields), move the reader off this element. The later If tests in
                             ' this pass then see the following whitespace node, whose empty name
                             ' matches none of them.
-                            If xmlrSettings.Name = "Datapath" Then
-                                txt_ProjectDataPath.Text = xmlrSettings.ReadElementContentAsString
+                            If xmlprojectreader.Name = "Datapath" Then
+                                txt_ProjectDataPath.Text = xmlprojectreader.ReadElementContentAsString
                             End If
-                            If xmlrSettings.Name = "Series" Then
-                                txt_series.Text = xmlrSettings.ReadElementContentAsString
+                            If xmlprojectreader.Name = "Series" Then
+                                txt_series.Text = xmlprojectreader.ReadElementContentAsString
                             End If
-                            If xmlrSettings.Name = "Title" Then
-                                txt_title.Text = xmlrSettings.ReadElementContentAsString
+                            If xmlprojectreader.Name = "Title" Then
+                                txt_title.Text = xmlprojectreader.ReadElementContentAsString
                             End If
-                            If xmlrSettings.Name = "Author" Then
-                                txt_author.Text = xmlrSettings.ReadElementContentAsString
+                            If xmlprojectreader.Name = "Author" Then
+                                txt_author.Text = xmlprojectreader.ReadElementContentAsString
                             End If
-                            If xmlrSettings.Name = "Illustrator" Then
-                                txt_illustrator.Text = xmlrSettings.ReadElementContentAsString
+                            If xmlprojectreader.Name = "Illustrator" Then
+                                txt_illustrator.Text = xmlprojectreader.ReadElementContentAsString
                             End If
-                            If xmlrSettings.Name = "Buildby" Then
-                                txt_buildby.Text = xmlrSettings.ReadElementContentAsString
+                            If xmlprojectreader.Name = "Buildby" Then
+                                txt_buildby.Text = xmlprojectreader.ReadElementContentAsString
                             End If
-                            If xmlrSettings.Name = "Playerfilename" Then
-                                txt_PlayerFilename.Text = xmlrSettings.ReadElementContentAsString
+                            If xmlprojectreader.Name = "Playerfilename" Then
+                                txt_PlayerFilename.Text = xmlprojectreader.ReadElementContentAsString
                             End If
-                            If xmlrSettings.Name = "Max_duration" Then
-                                cmb_Duration.SelectedIndex = Val(xmlrSettings.ReadInnerXml)
+                            If xmlprojectreader.Name = "Max_duration" Then
+                                cmb_Duration.SelectedIndex = Val(xmlprojectreader.ReadInnerXml)
                             End If
-                            If xmlrSettings.Name = "PlayerEnable" Then
-                                If xmlrSettings.ReadInnerXml = "True" Then
+                            If xmlprojectreader.Name = "PlayerEnable" Then
+                                If xmlprojectreader.ReadInnerXml = "True" Then
                                     chk_AddPlayerToOutput.Checked = True
                                 Else
                                     chk_AddPlayerToOutput.Checked = False
                                 End If
                             End If
-                            If xmlrSettings.Name = "CompressEnable" Then
-                                If xmlrSettings.ReadInnerXml = "True" Then
+                            If xmlprojectreader.Name = "CompressEnable" Then
+                                If xmlprojectreader.ReadInnerXml = "True" Then
                                     chk_CompressLoaderFile.Checked = True
                                 Else
                                     chk_CompressLoaderFile.Checked = False
                                 End If
                             End If
-                            If xmlrSettings.Name = "FastloaderEnable" Then
+                            If xmlprojectreader.Name = "FastloaderEnable" Then
                                 ' This relies on VB's implicit String-to-Boolean conversion. "True"
                                 ' and "False", as written by Boolean.ToString in Save_projectsettings,
                                 ' convert; any other text raises an exception.
-                                If xmlrSettings.ReadInnerXml Then
+                                If xmlprojectreader.ReadInnerXml Then
                                     chk_UseFastloader.Checked = True
                                 Else
                                     chk_UseFastloader.Checked = False
                                 End If
                             End If
-                            If xmlrSettings.Name = "SafeZoneEnable" Then
-                                If xmlrSettings.ReadInnerXml Then
+                            If xmlprojectreader.Name = "SafeZoneEnable" Then
+                                If xmlprojectreader.ReadInnerXml Then
                                     chk_AddSafeZone.Checked = True
                                 Else
                                     chk_AddSafeZone.Checked = False
                                 End If
                             End If
 
-                            If xmlrSettings.Name = "Frames" Then
-                                txt_totalframes.Text = xmlrSettings.ReadInnerXml
+                            If xmlprojectreader.Name = "Frames" Then
+                                txt_totalframes.Text = xmlprojectreader.ReadInnerXml
                                 ' The arrays are sized only when Frames is read, so Frames must come
                                 ' before any Frame element. Save_projectsettings keeps this order by
                                 ' writing it inside Info.
                                 Redim_ProjectArrays(Val(txt_totalframes.Text))
                             End If
 
-                            If xmlrSettings.Name = "ID" Then
+                            If xmlprojectreader.Name = "ID" Then
                                 ' The ID sets the array index for all frame fields read after it. Any
                                 ' field that comes before the first ID goes to index 0.
-                                current_id = Val(xmlrSettings.ReadInnerXml)
+                                current_id = Val(xmlprojectreader.ReadInnerXml)
                                 ' IDs above the frame count stop the loop on its next test. With And,
                                 ' Read is still called once more before the loop exits.
                                 If current_id > Val(txt_totalframes.Text) Then
@@ -302,42 +302,42 @@ Partial Public Class frm_Main
                                 End If
                             End If
 
-                            If xmlrSettings.Name = "Image" Then
-                                frame_imagefilename(current_id) = xmlrSettings.ReadElementContentAsString
+                            If xmlprojectreader.Name = "Image" Then
+                                frame_imagefilename(current_id) = xmlprojectreader.ReadElementContentAsString
                             End If
-                            If xmlrSettings.Name = "Contrast" Then
-                                frame_contrast(current_id) = Val(xmlrSettings.ReadInnerXml)
+                            If xmlprojectreader.Name = "Contrast" Then
+                                frame_contrast(current_id) = Val(xmlprojectreader.ReadInnerXml)
                             End If
-                            If xmlrSettings.Name = "Brightness" Then
-                                frame_brightness(current_id) = Val(xmlrSettings.ReadInnerXml)
+                            If xmlprojectreader.Name = "Brightness" Then
+                                frame_brightness(current_id) = Val(xmlprojectreader.ReadInnerXml)
                             End If
-                            If xmlrSettings.Name = "Thresshold" Then
-                                frame_thresshold(current_id) = Val(xmlrSettings.ReadInnerXml)
-                            End If
-
-                            If xmlrSettings.Name = "Advance" Then
-                                frame_advance(current_id) = Val(xmlrSettings.ReadInnerXml)
-                            End If
-                            If xmlrSettings.Name = "Align" Then
-                                frame_align(current_id) = Val(xmlrSettings.ReadInnerXml)
+                            If xmlprojectreader.Name = "Thresshold" Then
+                                frame_thresshold(current_id) = Val(xmlprojectreader.ReadInnerXml)
                             End If
 
-                            If xmlrSettings.Name = "Subtitle_A1" Then
-                                frame_text_A1(current_id) = xmlrSettings.ReadElementContentAsString
+                            If xmlprojectreader.Name = "Advance" Then
+                                frame_advance(current_id) = Val(xmlprojectreader.ReadInnerXml)
                             End If
-                            If xmlrSettings.Name = "Subtitle_A2" Then
-                                frame_text_A2(current_id) = xmlrSettings.ReadElementContentAsString
+                            If xmlprojectreader.Name = "Align" Then
+                                frame_align(current_id) = Val(xmlprojectreader.ReadInnerXml)
                             End If
-                            If xmlrSettings.Name = "Subtitle_B1" Then
-                                frame_text_B1(current_id) = xmlrSettings.ReadElementContentAsString
+
+                            If xmlprojectreader.Name = "Subtitle_A1" Then
+                                frame_text_A1(current_id) = xmlprojectreader.ReadElementContentAsString
                             End If
-                            If xmlrSettings.Name = "Subtitle_B2" Then
-                                frame_text_B2(current_id) = xmlrSettings.ReadElementContentAsString
+                            If xmlprojectreader.Name = "Subtitle_A2" Then
+                                frame_text_A2(current_id) = xmlprojectreader.ReadElementContentAsString
+                            End If
+                            If xmlprojectreader.Name = "Subtitle_B1" Then
+                                frame_text_B1(current_id) = xmlprojectreader.ReadElementContentAsString
+                            End If
+                            If xmlprojectreader.Name = "Subtitle_B2" Then
+                                frame_text_B2(current_id) = xmlprojectreader.ReadElementContentAsString
                             End If
                     End Select
                 End While
             Finally
-                xmlrSettings.Close()
+                xmlprojectreader.Close()
             End Try
 
             If Not My.Computer.FileSystem.DirectoryExists(txt_ProjectDataPath.Text) Then
@@ -399,7 +399,7 @@ Partial Public Class frm_Main
         Dim duration As Double
         Dim exomizer_prog As String
         Dim Playercode As String
-        Dim backup_playercode_file As String
+        Dim playercode_tmpfile As String
         Dim src_loaderfile As String
         Dim src_loaderfile2 As String
         Dim prg2tap_prog As String
@@ -410,15 +410,15 @@ Partial Public Class frm_Main
         Dim includePlayer As Boolean = False
         Dim newprocess As New Process
 
-        Dim playloaderparams As String
+        Dim playertap_tmpfile As String
         Dim safezoneflag As String
 
         ' The player file is read from the project data folder.
         Playercode = txt_ProjectDataPath.Text & "\" & txt_PlayerFilename.Text
         ' Plr1.tmp holds the player, either copied as is or compressed by exomizer. Plr2.tmp is
         ' the prg2tap output that AddPlayerProgram reads.
-        backup_playercode_file = txt_ProjectDataPath.Text & "\" & "Plr1.tmp"
-        playloaderparams = txt_ProjectDataPath.Text & "\" & "Plr2.tmp"
+        playercode_tmpfile = txt_ProjectDataPath.Text & "\" & "Plr1.tmp"
+        playertap_tmpfile = txt_ProjectDataPath.Text & "\" & "Plr2.tmp"
         exomizer_prog = System.IO.Path.GetFullPath(Application.StartupPath & "\Resources\") & "exomizer.exe"
         prg2tap_prog = System.IO.Path.GetFullPath(Application.StartupPath & "\Resources\") & "prg2tap.exe"
         src_loaderfile = System.IO.Path.GetFullPath(Application.StartupPath & "\Resources\") & "turboloader1.prg"
@@ -437,13 +437,13 @@ Partial Public Class frm_Main
         If chk_AddPlayerToOutput.Checked = True And My.Computer.FileSystem.FileExists(Playercode) Then
             includePlayer = True
             If chk_CompressLoaderFile.Checked = False Then
-                System.IO.File.Copy(Playercode, backup_playercode_file, True)
+                System.IO.File.Copy(Playercode, playercode_tmpfile, True)
             Else
                 newprocess.StartInfo.UseShellExecute = False
                 newprocess.StartInfo.RedirectStandardError = True
                 newprocess.StartInfo.CreateNoWindow = True
                 newprocess.StartInfo.FileName = exomizer_prog
-                newprocess.StartInfo.Arguments = " sfx sys " & Chr(34) & Playercode & Chr(34) & " -o " & Chr(34) & backup_playercode_file & Chr(34)
+                newprocess.StartInfo.Arguments = " sfx sys " & Chr(34) & Playercode & Chr(34) & " -o " & Chr(34) & playercode_tmpfile & Chr(34)
                 newprocess = System.Diagnostics.Process.Start(newprocess.StartInfo)
                 ' The wait ensures Plr1.tmp is complete before prg2tap reads it.
                 newprocess.WaitForExit()
@@ -457,17 +457,17 @@ Partial Public Class frm_Main
             ' The trailing space keeps the flag apart from the quoted filename that follows.
             If chk_AddSafeZone.Checked = False Then safezoneflag = "" Else safezoneflag = "-s "
             If chk_UseFastloader.Checked = False Then
-                newprocess.StartInfo.Arguments = " -n " & """" & "STRIPSTREAM" & """" & " " & safezoneflag & """" & backup_playercode_file & """" & " " & """" & playloaderparams & """"
+                newprocess.StartInfo.Arguments = " -n " & """" & "STRIPSTREAM" & """" & " " & safezoneflag & """" & playercode_tmpfile & """" & " " & """" & playertap_tmpfile & """"
                 newprocess = System.Diagnostics.Process.Start(newprocess.StartInfo)
                 newprocess.WaitForExit()
             Else
                 ' The turboloader programs are written to Plr2.tmp first. The safe-zone flag is
                 ' passed only in the player call below.
-                newprocess.StartInfo.Arguments = " -n " & """" & "STRIPSTREAM" & """" & " -p " & """" & src_loaderfile & """" & " " & """" & src_loaderfile2 & """" & " " & """" & playloaderparams & """"
+                newprocess.StartInfo.Arguments = " -n " & """" & "STRIPSTREAM" & """" & " -p " & """" & src_loaderfile & """" & " " & """" & src_loaderfile2 & """" & " " & """" & playertap_tmpfile & """"
                 newprocess = System.Diagnostics.Process.Start(newprocess.StartInfo)
                 newprocess.WaitForExit()
                 'generate a small turboloader alike file
-                newprocess.StartInfo.Arguments = " -n " & """" & "STRIPSTREAM" & """" & " -t " & "-a " & safezoneflag & """" & backup_playercode_file & """" & " " & """" & playloaderparams & """"
+                newprocess.StartInfo.Arguments = " -n " & """" & "STRIPSTREAM" & """" & " -t " & "-a " & safezoneflag & """" & playercode_tmpfile & """" & " " & """" & playertap_tmpfile & """"
                 ' This second call starts only after the loader call has exited, and it also
                 ' writes to Plr2.tmp.
                 newprocess = System.Diagnostics.Process.Start(newprocess.StartInfo)
@@ -490,7 +490,7 @@ Partial Public Class frm_Main
 
             'add the playercode at the beginning of the file
             If includePlayer Then
-                clsStripStream.AddPlayerProgram(playloaderparams, SaveFileDialog.FileName)
+                clsStripStream.AddPlayerProgram(playertap_tmpfile, SaveFileDialog.FileName)
             End If
 
             clsStripStream.Separator(SaveFileDialog.FileName, 320)
@@ -604,13 +604,13 @@ Partial Public Class frm_Main
 
 #Region "Real_time_preview"
 
-    Private Sub txt_subtitle_1_TextChanged(sender As System.Object, e As System.EventArgs) Handles txt_subtitle_A1.TextChanged
+    Private Sub txt_subtitle_A1_TextChanged(sender As System.Object, e As System.EventArgs) Handles txt_subtitle_A1.TextChanged
         ' Each edit is stored at once in the slot of the frame shown, so saving needs no copy-back
         ' step.
         frame_text_A1(numctrl_currentframe.Value) = txt_subtitle_A1.Text
     End Sub
 
-    Private Sub txt_subtitle_2_TextChanged(sender As System.Object, e As System.EventArgs) Handles txt_subtitle_A2.TextChanged
+    Private Sub txt_subtitle_A2_TextChanged(sender As System.Object, e As System.EventArgs) Handles txt_subtitle_A2.TextChanged
         frame_text_A2(numctrl_currentframe.Value) = txt_subtitle_A2.Text
     End Sub
 
