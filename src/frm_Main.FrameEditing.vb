@@ -240,7 +240,7 @@ Partial Public Class frm_Main
         End If
     End Sub
 
-    Private Sub AboutToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles AboutToolStripMenuItem1.Click
+    Private Sub AboutToolStripMenuItem1_Click(sender As System.Object, e As System.EventArgs) Handles AboutToolStripMenuItem1.Click
         MsgBox("StripStream is created by Sam Porter" & vbCrLf _
                & "Version 1.0 (build date: 2023-03-26)" & vbCrLf _
                & vbCrLf _

@@ -1,7 +1,7 @@
 Partial Public Class frm_Main
     Inherits System.Windows.Forms.Form
 
-    Private Sub Form1_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frm_Main_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' With no project open, the form closes without prompting or saving settings.
         If project.available Then
             If MessageBox.Show("Are you sure you want to exit?", "Exit program?", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
@@ -15,7 +15,7 @@ Partial Public Class frm_Main
         End If
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frm_Main_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Called with 0 frames, so the per-frame loop is skipped while the arrays are still empty.
         Set_defaultvalues(0)
         ' Clear_project sets the total frames to 0 before it resets the frame counter. The
@@ -305,7 +305,7 @@ Partial Public Class frm_Main
         End If
     End Sub
 
-    Private Sub ExitToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles toolstrip_Exit.Click
+    Private Sub toolstrip_Exit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles toolstrip_Exit.Click
         Me.Close()
     End Sub
 

@@ -327,10 +327,10 @@ Public Class EditorTests
         Dim folder = NewFolder()
         Dim form = NewProject(folder)
         form.txt_author.Text = "Someone"
-        Run(form, "ExitToolStripMenuItem_Click", "No")
+        Run(form, "toolstrip_Exit_Click", "No")
         Assert.False(form.IsDisposed)
 
-        Run(form, "ExitToolStripMenuItem_Click", "Yes", "Yes")
+        Run(form, "toolstrip_Exit_Click", "Yes", "Yes")
         Assert.True(form.IsDisposed)
         Assert.Equal("Someone", XDocument.Load(Path.Combine(folder, "tale.SST")).Descendants("Author").Single().Value)
     End Sub
